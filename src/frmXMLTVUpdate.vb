@@ -35,12 +35,12 @@ Public Class frmXMLTVUpdate
     Public Property DownloadTime() As Date
         Get
             ' The picker shows only a time, so only the time of day here is meaningful.
-            m_oDownloadTime = CDate(DateTimePicker1.Text)
+            m_oDownloadTime = DateTimePicker1.Value
             Return m_oDownloadTime
         End Get
         Set(ByVal Value As Date)
             m_oDownloadTime = Value
-            DateTimePicker1.Text = CStr(m_oDownloadTime)
+            DateTimePicker1.Value = m_oDownloadTime
         End Set
     End Property
 
