@@ -83,7 +83,7 @@ Module Startup
         Try
             Select Case m_CountryListing
                 Case CountryListing.USCanada
-                    oStart.FileName = Chr(34) & m_szApplicationPath & "\xmltv\Run update TV listings - US.bat" & Chr(34)
+                    oStart.FileName = m_szApplicationPath & "\xmltv\Run update TV listings - US.bat"
 
                     'USCanada - need to get the time zone correct for direct TV.  Use our utc values to get the time offset for EST,EDT (-5), CST,CDT (-6), MST, MDT(-7), PST, PDT(-8)
                     Select Case System.TimeZone.CurrentTimeZone.GetUtcOffset(Now).Hours - System.TimeZone.CurrentTimeZone.GetDaylightChanges(Now.Year).Delta.Hours
@@ -122,13 +122,13 @@ Module Startup
                     oFile.Close()
 
                 Case CountryListing.UnitedKingdom
-                    oStart.FileName = Chr(34) & m_szApplicationPath & "\xmltv\Run update TV listings-UK.bat" & Chr(34)
+                    oStart.FileName = m_szApplicationPath & "\xmltv\Run update TV listings-UK.bat"
                 Case CountryListing.SwedenNorway
-                    oStart.FileName = Chr(34) & m_szApplicationPath & "\xmltv\Run update TV listings-Sweden-Norway.bat" & Chr(34)
+                    oStart.FileName = m_szApplicationPath & "\xmltv\Run update TV listings-Sweden-Norway.bat"
                 Case CountryListing.GermanyAustria
-                    oStart.FileName = Chr(34) & m_szApplicationPath & "\xmltv\Run update TV listings-German.bat" & Chr(34)
+                    oStart.FileName = m_szApplicationPath & "\xmltv\Run update TV listings-German.bat"
                 Case CountryListing.Denmark
-                    oStart.FileName = Chr(34) & m_szApplicationPath & "\xmltv\Run update TV listings-Denmark.bat" & Chr(34)
+                    oStart.FileName = m_szApplicationPath & "\xmltv\Run update TV listings-Denmark.bat"
             End Select
         Catch
         End Try

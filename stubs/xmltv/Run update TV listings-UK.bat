@@ -1,0 +1,3 @@
+#!/bin/sh
+# Stand-in for the XMLTV package's "Run update TV listings-UK.bat" (United Kingdom): hands on to update-listings.sh.
+exec "$(dirname "$0")/update-listings.sh" "$@"
