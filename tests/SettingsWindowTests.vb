@@ -38,13 +38,16 @@ Public Class SettingsWindowTests
     Public Sub CancelWritesNothing()
         WriteSettings(WriteListing("Alpha"), 0, True, "")
         Dim szBefore As String = File.ReadAllText(SettingsFile)
+        Dim bShown As Boolean
 
         OpenWindow(Sub(oForm)
+                       bShown = True
                        oForm.numDaysofData.Value = 9
                        oForm.chkChannelNames.Checked = False
                        oForm.btnCancel.PerformClick()
                    End Sub)
 
+        Assert.True(bShown)
         Assert.Equal(szBefore, File.ReadAllText(SettingsFile))
     End Sub
 
