@@ -136,7 +136,7 @@ Public Class DailyTrigger
         m_dtBeginDate = dtBeginDate
     End Sub
 
-    'The first run at the trigger's time on or after its begin date, then every DaysInterval days
+    'The first run at the trigger's time on or after its begin date, then one every so many days
     Friend Function NextRunTime() As Date
         Dim dtRun As Date = m_dtBeginDate.AddHours(m_iHour).AddMinutes(m_iMinutes)
         Do While dtRun < Date.Now
