@@ -226,7 +226,8 @@ Module Startup
                 'Save our automatic update settings
                 m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("DownloadFrequency").InnerXml = CStr(oInterface.DownloadFrequency)
                 m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("NumDaysOfData").InnerXml = CStr(oInterface.DaysOfData)
-                m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("AccountPswd").InnerXml = oInterface.txtPassword.Text
+                'The Task Scheduler keeps the password: the settings file holds none
+                m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("AccountPswd").InnerXml = ""
                 m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("AccountName").InnerXml = oInterface.txtUserName.Text
 
                 'Save the download time with leading zeros so we aren't misinterpreting the hours/minutes

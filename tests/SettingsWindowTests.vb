@@ -29,7 +29,7 @@ Public Class SettingsWindowTests
         Assert.Equal("0705", Setting("DownloadTime"))
         Assert.Equal("3", Setting("DownloadFrequency"))
         Assert.Equal("viewer", Setting("AccountName"))
-        Assert.Equal("secret", Setting("AccountPswd"))
+        Assert.Equal("", Setting("AccountPswd"))
         Assert.Equal("-0500", Setting("TimeZoneString"))
         Assert.Equal("False", Setting("Channels/@FixChannelIDs"))
     End Sub
