@@ -244,6 +244,7 @@ Module Startup
                 End If
             End If
         Catch
+            MessageBox.Show("There was a problem loading or saving the settings: " & Err.Description, "Problem with settings", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
         End Try
 
         oInterface = Nothing

@@ -73,6 +73,27 @@ Friend Module Program
         If oFailure IsNot Nothing Then Throw oFailure
     End Sub
 
+    'Starts the program with no argument and gives the caption of the message it shows, closing it
+    Friend Function ShownMessage() As String
+        Dim oTimer As New Timer With {.Interval = 100}
+        Dim szCaption As String = ""
+        AddHandler oTimer.Tick,
+            Sub()
+                For Each oForm As Form In Application.OpenForms
+                    If TypeOf oForm Is frmXMLTVUpdate OrElse Not oForm.Visible Then Continue For
+                    oTimer.Stop()
+                    szCaption = oForm.Text
+                    oForm.Close()
+                    Return
+                Next
+            End Sub
+        Startup.GetMethod("Main").Invoke(Nothing, Nothing)
+        oTimer.Start()
+        Startup.GetMethod("CallUserInterface", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
+        oTimer.Dispose()
+        Return szCaption
+    End Function
+
     'Runs the built program as the scheduled task or the batch file does
     Friend Sub RunProgram(ByVal szArgument As String)
         Dim oStart As New ProcessStartInfo("mono", """" & Path.Combine(BuildFolder, "XMLTVAutomate.exe") & """ " & szArgument)

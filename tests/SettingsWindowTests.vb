@@ -52,6 +52,14 @@ Public Class SettingsWindowTests
     End Sub
 
     <Fact>
+    Public Sub AMissingSettingIsReported()
+        WriteSettings(WriteListing("Alpha"), 0, False, "")
+        File.WriteAllText(SettingsFile, File.ReadAllText(SettingsFile).Replace("<TimeZoneString></TimeZoneString>", ""))
+
+        Assert.Equal("Problem with settings", ShownMessage())
+    End Sub
+
+    <Fact>
     Public Sub ChannelNamesAreFilledRenamedAndCleared()
         WriteSettings(WriteListing("Alpha", "Beta", "Gamma"), 0, True, "")
         Dim szListed As String = ""
