@@ -331,11 +331,11 @@ Module Startup
                 szTimeZone = CStr(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("TimeZoneString").InnerXml)
                 For i = 0 To m_oXML.SelectSingleNode("tv").SelectNodes("programme").Count - 1
                     szTempstr = m_oXML.SelectSingleNode("tv").SelectNodes("programme").Item(i).Attributes("start").Value
-                    szTempstr = szTempstr.Substring(0, szTempstr.IndexOf(" ")) & " " & szTimeZone
+                    szTempstr = szTempstr.Split(" "c)(0) & " " & szTimeZone
                     m_oXML.SelectSingleNode("tv").SelectNodes("programme").Item(i).Attributes("start").Value = szTempstr
                     If Not IsNothing(m_oXML.SelectSingleNode("tv").SelectNodes("programme").Item(i).Attributes("stop")) Then
                         szTempstr = m_oXML.SelectSingleNode("tv").SelectNodes("programme").Item(i).Attributes("stop").Value
-                        szTempstr = szTempstr.Substring(0, szTempstr.IndexOf(" ")) & " " & szTimeZone
+                        szTempstr = szTempstr.Split(" "c)(0) & " " & szTimeZone
                         m_oXML.SelectSingleNode("tv").SelectNodes("programme").Item(i).Attributes("stop").Value = szTempstr
                     End If
                 Next
