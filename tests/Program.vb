@@ -65,11 +65,7 @@ Friend Module Program
                     oForm.btnCancel.PerformClick()
                 End Try
             End Sub
-        'Under the test host Main gets the host's arguments: it loads the settings and starts nothing
-        Startup.GetMethod("Main").Invoke(Nothing, Nothing)
-        oTimer.Start()
-        Startup.GetMethod("CallUserInterface", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
-        oTimer.Dispose()
+        Start(oTimer)
         If oFailure IsNot Nothing Then Throw oFailure
     End Sub
 
@@ -87,12 +83,17 @@ Friend Module Program
                     Return
                 Next
             End Sub
+        Start(oTimer)
+        Return szCaption
+    End Function
+
+    'Under the test host Main gets the host's arguments: it loads the settings and starts nothing
+    Private Sub Start(ByVal oTimer As Timer)
         Startup.GetMethod("Main").Invoke(Nothing, Nothing)
         oTimer.Start()
         Startup.GetMethod("CallUserInterface", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, Nothing)
         oTimer.Dispose()
-        Return szCaption
-    End Function
+    End Sub
 
     'Runs the built program as the scheduled task or the batch file does
     Friend Sub RunProgram(ByVal szArgument As String)
