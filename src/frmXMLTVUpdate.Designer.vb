@@ -2,12 +2,12 @@ Partial Class frmXMLTVUpdate
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents btnCancel As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents btnSetFilename As System.Windows.Forms.Button
     Friend WithEvents numDaysofData As System.Windows.Forms.NumericUpDown
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents cmbCountryListings As System.Windows.Forms.ComboBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents DateTimePicker1 As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpDownloadTime As System.Windows.Forms.DateTimePicker
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents numDataFrequency As System.Windows.Forms.NumericUpDown
@@ -39,7 +39,7 @@ Partial Class frmXMLTVUpdate
     Friend WithEvents lvChannelIDs As System.Windows.Forms.ListView
     Friend WithEvents Label14 As System.Windows.Forms.Label
     Friend WithEvents chkChannelNames As System.Windows.Forms.CheckBox
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents btnClearChannels As System.Windows.Forms.Button
 
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -63,13 +63,13 @@ Partial Class frmXMLTVUpdate
         Me.Label2 = New System.Windows.Forms.Label
         Me.cmbCountryListings = New System.Windows.Forms.ComboBox
         Me.Label3 = New System.Windows.Forms.Label
-        Me.DateTimePicker1 = New System.Windows.Forms.DateTimePicker
+        Me.dtpDownloadTime = New System.Windows.Forms.DateTimePicker
         Me.Label4 = New System.Windows.Forms.Label
         Me.numDataFrequency = New System.Windows.Forms.NumericUpDown
         Me.Label5 = New System.Windows.Forms.Label
         Me.Label6 = New System.Windows.Forms.Label
         Me.lblXMLTVDestination = New System.Windows.Forms.Label
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.btnSetFilename = New System.Windows.Forms.Button
         Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog
         Me.btnOK = New System.Windows.Forms.Button
         Me.btnCancel = New System.Windows.Forms.Button
@@ -91,7 +91,7 @@ Partial Class frmXMLTVUpdate
         Me.Panel3 = New System.Windows.Forms.Panel
         Me.chkChannelNames = New System.Windows.Forms.CheckBox
         Me.Label14 = New System.Windows.Forms.Label
-        Me.Button2 = New System.Windows.Forms.Button
+        Me.btnClearChannels = New System.Windows.Forms.Button
         Me.lvChannelIDs = New System.Windows.Forms.ListView
         Me.ColumnHeader1 = New System.Windows.Forms.ColumnHeader
         Me.chkFixChannelIDs = New System.Windows.Forms.CheckBox
@@ -146,15 +146,15 @@ Partial Class frmXMLTVUpdate
         Me.Label3.TabIndex = 4
         Me.Label3.Text = "Time during day to download data"
         '
-        'DateTimePicker1
+        'dtpDownloadTime
         '
-        Me.DateTimePicker1.CustomFormat = "hh:mm"
-        Me.DateTimePicker1.Format = System.Windows.Forms.DateTimePickerFormat.Time
-        Me.DateTimePicker1.Location = New System.Drawing.Point(104, 112)
-        Me.DateTimePicker1.Name = "DateTimePicker1"
-        Me.DateTimePicker1.ShowUpDown = True
-        Me.DateTimePicker1.Size = New System.Drawing.Size(96, 20)
-        Me.DateTimePicker1.TabIndex = 5
+        Me.dtpDownloadTime.CustomFormat = "hh:mm"
+        Me.dtpDownloadTime.Format = System.Windows.Forms.DateTimePickerFormat.Time
+        Me.dtpDownloadTime.Location = New System.Drawing.Point(104, 112)
+        Me.dtpDownloadTime.Name = "dtpDownloadTime"
+        Me.dtpDownloadTime.ShowUpDown = True
+        Me.dtpDownloadTime.Size = New System.Drawing.Size(96, 20)
+        Me.dtpDownloadTime.TabIndex = 5
         '
         'Label4
         '
@@ -197,13 +197,13 @@ Partial Class frmXMLTVUpdate
         Me.lblXMLTVDestination.Size = New System.Drawing.Size(416, 24)
         Me.lblXMLTVDestination.TabIndex = 12
         '
-        'Button1
+        'btnSetFilename
         '
-        Me.Button1.Location = New System.Drawing.Point(480, 72)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(56, 40)
-        Me.Button1.TabIndex = 13
-        Me.Button1.Text = "Set filename"
+        Me.btnSetFilename.Location = New System.Drawing.Point(480, 72)
+        Me.btnSetFilename.Name = "btnSetFilename"
+        Me.btnSetFilename.Size = New System.Drawing.Size(56, 40)
+        Me.btnSetFilename.TabIndex = 13
+        Me.btnSetFilename.Text = "Set filename"
         '
         'SaveFileDialog1
         '
@@ -266,7 +266,7 @@ Partial Class frmXMLTVUpdate
         '
         Me.Panel1.BackColor = System.Drawing.Color.PapayaWhip
         Me.Panel1.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.Panel1.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtUserName, Me.Label12, Me.Label11, Me.lblTaskStatus, Me.txtPassword, Me.Label7, Me.Label8, Me.Label3, Me.Label4, Me.DateTimePicker1, Me.Label5, Me.numDataFrequency})
+        Me.Panel1.Controls.AddRange(New System.Windows.Forms.Control() {Me.txtUserName, Me.Label12, Me.Label11, Me.lblTaskStatus, Me.txtPassword, Me.Label7, Me.Label8, Me.Label3, Me.Label4, Me.dtpDownloadTime, Me.Label5, Me.numDataFrequency})
         Me.Panel1.Location = New System.Drawing.Point(8, 216)
         Me.Panel1.Name = "Panel1"
         Me.Panel1.Size = New System.Drawing.Size(624, 152)
@@ -319,7 +319,7 @@ Partial Class frmXMLTVUpdate
         '
         Me.Panel2.BackColor = System.Drawing.Color.PapayaWhip
         Me.Panel2.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.Panel2.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label1, Me.cmbCountryListings, Me.numDaysofData, Me.Label2, Me.Label6, Me.lblXMLTVDestination, Me.Button1})
+        Me.Panel2.Controls.AddRange(New System.Windows.Forms.Control() {Me.Label1, Me.cmbCountryListings, Me.numDaysofData, Me.Label2, Me.Label6, Me.lblXMLTVDestination, Me.btnSetFilename})
         Me.Panel2.Location = New System.Drawing.Point(8, 40)
         Me.Panel2.Name = "Panel2"
         Me.Panel2.Size = New System.Drawing.Size(624, 120)
@@ -364,7 +364,7 @@ Partial Class frmXMLTVUpdate
         'Panel3
         '
         Me.Panel3.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.Panel3.Controls.AddRange(New System.Windows.Forms.Control() {Me.chkChannelNames, Me.Label14, Me.Button2, Me.lvChannelIDs})
+        Me.Panel3.Controls.AddRange(New System.Windows.Forms.Control() {Me.chkChannelNames, Me.Label14, Me.btnClearChannels, Me.lvChannelIDs})
         Me.Panel3.Location = New System.Drawing.Point(288, 80)
         Me.Panel3.Name = "Panel3"
         Me.Panel3.Size = New System.Drawing.Size(368, 296)
@@ -387,13 +387,13 @@ Partial Class frmXMLTVUpdate
         Me.Label14.TabIndex = 5
         Me.Label14.Text = "Click channel to change the display name"
         '
-        'Button2
+        'btnClearChannels
         '
-        Me.Button2.Location = New System.Drawing.Point(16, 136)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(88, 32)
-        Me.Button2.TabIndex = 7
-        Me.Button2.Text = "Clear channel changes"
+        Me.btnClearChannels.Location = New System.Drawing.Point(16, 136)
+        Me.btnClearChannels.Name = "btnClearChannels"
+        Me.btnClearChannels.Size = New System.Drawing.Size(88, 32)
+        Me.btnClearChannels.TabIndex = 7
+        Me.btnClearChannels.Text = "Clear channel changes"
         '
         'lvChannelIDs
         '

@@ -35,12 +35,12 @@ Public Class frmXMLTVUpdate
     Public Property DownloadTime() As Date
         Get
             ' The picker shows only a time, so only the time of day here is meaningful.
-            m_oDownloadTime = DateTimePicker1.Value
+            m_oDownloadTime = dtpDownloadTime.Value
             Return m_oDownloadTime
         End Get
         Set(ByVal Value As Date)
             m_oDownloadTime = Value
-            DateTimePicker1.Value = m_oDownloadTime
+            dtpDownloadTime.Value = m_oDownloadTime
         End Set
     End Property
 
@@ -88,7 +88,7 @@ Public Class frmXMLTVUpdate
         End Set
     End Property
 
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnSetFilename_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSetFilename.Click
         Dim oResult As System.Windows.Forms.DialogResult
 
         SaveFileDialog1.CheckFileExists = False
@@ -115,7 +115,7 @@ Public Class frmXMLTVUpdate
         If chkChannelNames.Checked Then LoadChannels()
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkChannelNames.CheckedChanged
+    Private Sub chkChannelNames_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkChannelNames.CheckedChanged
         lvChannelIDs.Enabled = chkChannelNames.Checked
         If lvChannelIDs.Enabled = False Then
             lvChannelIDs.Items.Clear()
@@ -153,7 +153,7 @@ Public Class frmXMLTVUpdate
         Me.Cursor = Cursors.Default
     End Sub
 
-    Private Sub btnClearChannels_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub btnClearChannels_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClearChannels.Click
         Dim iIdx As Integer
 
         For iIdx = 0 To m_oXML.SelectSingleNode("XMLTVSettings").SelectSingleNode("Channels").ChildNodes.Count - 1

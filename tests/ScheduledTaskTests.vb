@@ -4,7 +4,7 @@ Public Class ScheduledTaskTests
     Public Sub SaveSchedulesTheUpdateAndTheWindowShowsItsNextRun()
         WriteSettings(WriteListing("Alpha"), 0, False, "")
         OpenWindow(Sub(oForm)
-                       oForm.DateTimePicker1.Value = Today.AddHours(6).AddMinutes(30)
+                       oForm.dtpDownloadTime.Value = Today.AddHours(6).AddMinutes(30)
                        oForm.numDataFrequency.Value = 2
                        oForm.txtUserName.Text = "viewer"
                        oForm.txtPassword.Text = "secret"

@@ -9,11 +9,11 @@ Public Class SettingsWindowTests
 
         OpenWindow(Sub(oForm)
                        szShown = oForm.DaysOfData & "|" & oForm.cmbCountryListings.Text & "|" & oForm.lblXMLTVDestination.Text & "|" &
-                           oForm.DateTimePicker1.Value.ToString("HH:mm") & "|" & oForm.DownloadFrequency & "|" & oForm.txtUserName.Text & "|" & oForm.txtTimeZone.Text & "|" & oForm.chkFixChannelIDs.Checked
+                           oForm.dtpDownloadTime.Value.ToString("HH:mm") & "|" & oForm.DownloadFrequency & "|" & oForm.txtUserName.Text & "|" & oForm.txtTimeZone.Text & "|" & oForm.chkFixChannelIDs.Checked
                        oForm.numDaysofData.Value = 5
                        oForm.cmbCountryListings.SelectedIndex = 1
                        oForm.lblXMLTVDestination.Text = szNewDataFile
-                       oForm.DateTimePicker1.Value = Today.AddHours(7).AddMinutes(5)
+                       oForm.dtpDownloadTime.Value = Today.AddHours(7).AddMinutes(5)
                        oForm.numDataFrequency.Value = 3
                        oForm.txtUserName.Text = "viewer"
                        oForm.txtPassword.Text = "secret"
@@ -86,7 +86,7 @@ Public Class SettingsWindowTests
         szListed = ""
         OpenWindow(Sub(oForm)
                        szListed = oForm.lvChannelIDs.Items(1).Text
-                       oForm.Button2.PerformClick()
+                       oForm.btnClearChannels.PerformClick()
                        oForm.btnOK.PerformClick()
                    End Sub)
 
