@@ -182,11 +182,11 @@ Module Startup
     Private Sub CallUserInterface()
         Try
             'Call up the User Interface
-            Dim szTemp As String = CType(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("DownloadTime").InnerXml, String)
+            Dim szTemp As String = m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("DownloadTime").InnerXml
             oInterface = New frmXMLTVUpdate
             oInterface.DownloadTime = New Date(Now.Year, Now.Month, Now.Day, CInt(szTemp.Substring(0, 2)), CInt(szTemp.Substring(2, 2)), 0)
             oInterface.XMLTVPath = m_szXMLTVCopyPath
-            oInterface.CountryGrabber = CInt(m_CountryListing)
+            oInterface.CountryGrabber = m_CountryListing
             oInterface.DownloadFrequency = CInt(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("DownloadFrequency").InnerXml)
             oInterface.DaysOfData = CInt(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("NumDaysOfData").InnerXml)
             oInterface.txtPassword.Text = m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("AccountPswd").InnerXml
@@ -231,14 +231,14 @@ Module Startup
                 m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("AccountName").InnerXml = oInterface.txtUserName.Text
 
                 'Save the download time with leading zeros so we aren't misinterpreting the hours/minutes
-                m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("DownloadTime").InnerXml = CStr(oInterface.DownloadTime.Hour.ToString.PadLeft(2, "0"c)) & CStr(oInterface.DownloadTime.Minute.ToString.PadLeft(2, "0"c))
+                m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("DownloadTime").InnerXml = oInterface.DownloadTime.Hour.ToString.PadLeft(2, "0"c) & oInterface.DownloadTime.Minute.ToString.PadLeft(2, "0"c)
                 m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("Channels").Attributes("FixChannelIDs").Value = oInterface.chkFixChannelIDs.Checked.ToString
 
                 'Then loan our changes
                 Call UpdateChannelSettings(False)
 
                 m_oSettings.Save(m_szSettings)
-                Call UpdateAutomaticDownload(True, oInterface.DownloadFrequency, CStr(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("DownloadTime").InnerXml), oInterface.txtUserName.Text, oInterface.txtPassword.Text)
+                Call UpdateAutomaticDownload(True, oInterface.DownloadFrequency, m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("DownloadTime").InnerXml, oInterface.txtUserName.Text, oInterface.txtPassword.Text)
                 If oInterface.DialogResult = DialogResult.Retry Then
                     Call UpdateXMLTVListings()
                 End If
@@ -262,7 +262,7 @@ Module Startup
 
             'Set up our automatic triggers
             m_oTask.Triggers.Clear()
-            m_oTask.Triggers.Add(New TaskScheduler.DailyTrigger(CShort(CInt(szTimeOfDay.Substring(0, 2))), CShort(CInt(szTimeOfDay.Substring(2, 2))), CShort(iNumDaysBetween)))
+            m_oTask.Triggers.Add(New TaskScheduler.DailyTrigger(CShort(szTimeOfDay.Substring(0, 2)), CShort(szTimeOfDay.Substring(2, 2)), CShort(iNumDaysBetween)))
 
             'Set our working directory to our path (so we can find the xmltv.exe file) and save our task
             m_oTask.WorkingDirectory = m_szApplicationPath
@@ -328,7 +328,7 @@ Module Startup
         'Fix our time zone listings
         Try
             If m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("TimeZoneString").InnerXml <> "" Then
-                szTimeZone = CStr(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("TimeZoneString").InnerXml)
+                szTimeZone = m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("TimeZoneString").InnerXml
                 For i = 0 To m_oXML.SelectSingleNode("tv").SelectNodes("programme").Count - 1
                     szTempstr = m_oXML.SelectSingleNode("tv").SelectNodes("programme").Item(i).Attributes("start").Value
                     szTempstr = szTempstr.Split(" "c)(0) & " " & szTimeZone
@@ -357,12 +357,12 @@ Module Startup
             End If
         End Try
 
-        If CStr(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("Channels").Attributes("UseChannelValues").Value) = "True" And CDbl(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("XMLTVDataGrabber").InnerXml) <> 2 Then
+        If m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("Channels").Attributes("UseChannelValues").Value = "True" And CDbl(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("XMLTVDataGrabber").InnerXml) <> 2 Then
             Try
                 For i = 0 To m_oXML.SelectSingleNode("tv").SelectNodes("channel").Count - 1
-                    If i > CInt(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("Channels").ChildNodes.Count - 1) Then Exit For
+                    If i > m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("Channels").ChildNodes.Count - 1 Then Exit For
 
-                    m_oXML.SelectSingleNode("tv").SelectNodes("channel").Item(i).SelectSingleNode("display-name").InnerXml = CType(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("Channels").ChildNodes(i).Attributes("display-Name").Value, String)
+                    m_oXML.SelectSingleNode("tv").SelectNodes("channel").Item(i).SelectSingleNode("display-name").InnerXml = m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("Channels").ChildNodes(i).Attributes("display-Name").Value
                 Next
             Catch
 

@@ -52,7 +52,7 @@ Public Class frmXMLTVUpdate
         Set(ByVal Value As Integer)
             m_iNumDaysOfData = Value
             ' Outside the default NumericUpDown range of 0 to 100 this throws.
-            numDaysofData.Value = CDec(m_iNumDaysOfData)
+            numDaysofData.Value = m_iNumDaysOfData
         End Set
     End Property
 
@@ -72,7 +72,7 @@ Public Class frmXMLTVUpdate
         End Get
         Set(ByVal Value As Integer)
             m_iDownloadFrequency = Value
-            numDataFrequency.Value = CDec(m_iDownloadFrequency)
+            numDataFrequency.Value = m_iDownloadFrequency
         End Set
     End Property
 
