@@ -146,7 +146,7 @@ Module Startup
             iNumDays = CInt(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("NumDaysOfData").InnerXml)
             oStart.Arguments = Chr(34) & m_szApplicationPath & "\xmltv\xmltv.exe" & Chr(34) & " " & CStr(iNumDays) & " " & Chr(34) & m_szXMLTVCopyPath & Chr(34)
 
-            If CBool(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("Channels").Attributes("UseChannelValues").Value) = bStatus Or CDbl(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("XMLTVDataGrabber").InnerXml) = 1 Then
+            If CBool(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("Channels").Attributes("UseChannelValues").Value) = bStatus Or CDbl(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("XMLTVDataGrabber").InnerXml) = CountryListing.UnitedKingdom Then
                 'We're going to replace our creation of the Xml document.  I'll return the channel names from my xml document instead of teh xmltv package
                 oStart.Arguments &= " " & Chr(34) & System.Reflection.Assembly.GetExecutingAssembly.Location & Chr(34) & " /fix"
             Else
@@ -156,14 +156,14 @@ Module Startup
             'Now, let's fix what the users are complaining about.  Here, I'm going to correct the
             'values to grab for the xmltv program.
             'OK, now, need to check for bFixSpelling and if we need to fix it, then call the fix program
-            If CDbl(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("XMLTVDataGrabber").InnerXml) = 0 Then
+            If CDbl(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("XMLTVDataGrabber").InnerXml) = CountryListing.USCanada Then
                 If CBool(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("Channels").Attributes("FixChannelIDs").Value) = bStatus Then
                     'Need to call this process
                     oStart.Arguments &= " " & Chr(34) & m_szApplicationPath & "\xmltv\FixXMLTVListings" & Chr(34) & " " & Chr(34) & m_szXMLTVCopyPath & Chr(34)
                 Else
                     oStart.Arguments &= " do nothing"
                 End If
-            ElseIf CDbl(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("XMLTVDataGrabber").InnerXml) = 1 Then
+            ElseIf CDbl(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("XMLTVDataGrabber").InnerXml) = CountryListing.UnitedKingdom Then
             End If
 
             'Run the process to re-download the XMLTV data
@@ -357,7 +357,7 @@ Module Startup
             End If
         End Try
 
-        If m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("Channels").Attributes("UseChannelValues").Value = "True" And CDbl(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("XMLTVDataGrabber").InnerXml) <> 2 Then
+        If m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("Channels").Attributes("UseChannelValues").Value = "True" And CDbl(m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("XMLTVDataGrabber").InnerXml) <> CountryListing.GermanyAustria Then
             Try
                 For i = 0 To m_oXML.SelectSingleNode("tv").SelectNodes("channel").Count - 1
                     If i > m_oSettings.SelectSingleNode("XMLTVSettings").SelectSingleNode("Channels").ChildNodes.Count - 1 Then Exit For
